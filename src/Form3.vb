@@ -13,7 +13,7 @@ Public Class Form3
     'On FORM3 load, load items into listbox from autoCompleteData
     Private Sub Form3_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         'Put data in listbox
-        For str = 0 To autoCompleteData.Count - 1
+        For str As Integer = 0 To autoCompleteData.Count - 1
             listAutoComplete.Items.Add(autoCompleteData.Item(str))
         Next
 
@@ -39,7 +39,7 @@ Public Class Form3
         My.Settings.AutoCompleteData = New StringCollection 'reset all values in xml config
         autoCompleteData = New AutoCompleteStringCollection
 
-        For str = 0 To listAutoComplete.Items.Count - 1
+        For str As Integer = 0 To listAutoComplete.Items.Count - 1
             My.Settings.AutoCompleteData.Add(listAutoComplete.Items.Item(str)) 'add to xml config
             autoCompleteData.Add(listAutoComplete.Items.Item(str)) 'add to variable for FORM1
         Next
@@ -74,7 +74,7 @@ Public Class Form3
 
     'Delete Button
     Private Sub btnDelete_Click(sender As Object, e As EventArgs) Handles btnDelete.Click
-        For str = 0 To listAutoComplete.SelectedItems.Count - 1
+        For str As Integer = 0 To listAutoComplete.SelectedItems.Count - 1
             ' Each RemoveAt shifts the later entries up and drops the removed one from the
             ' selection, so index 0 of SelectedIndices is always the next selected entry. The
             ' count is read once at loop start; with nothing selected the loop does not run, but
@@ -101,7 +101,7 @@ Public Class Form3
     Private Sub listAutoComplete_KeyUp(sender As Object, e As KeyEventArgs) Handles listAutoComplete.KeyUp
         'Delete Item From List
         If e.KeyCode = Keys.Delete Then
-            For str = 0 To listAutoComplete.SelectedItems.Count - 1
+            For str As Integer = 0 To listAutoComplete.SelectedItems.Count - 1
                 ' Each RemoveAt shifts the later entries up, so SelectedIndices(0) is always the
                 ' next selected entry.
                 listAutoComplete.Items.RemoveAt(listAutoComplete.SelectedIndices(0))
