@@ -64,6 +64,15 @@ Namespace NetworkToolset.NetStat
             Me.m_remoteEndPoint = New IPEndPoint(remoteAddress, remotePort)
         End Sub
 
+        ''' <summary>
+        ''' A UDP endpoint has only its local end and process: RemoteEndPoint stays Nothing and
+        ''' State Unknown.
+        ''' </summary>
+        Public Sub New(ByVal udpRow As IpHelper.UdpRow)
+            Me.m_processId = udpRow.owningPid
+            Me.m_localEndPoint = New IPEndPoint(CLng(udpRow.localAddr), udpRow.localPort1 * 256 + udpRow.localPort2)
+        End Sub
+
         Public ReadOnly Property LocalEndPoint() As IPEndPoint
             Get
                 Return m_localEndPoint
@@ -133,7 +142,8 @@ Namespace NetworkToolset.NetStat
         End Function
 
         ''' <summary>
-        ''' Follows the same size query, allocate, read and free sequence as GetExtendedTcpTable.
+        ''' Follows the same size query, allocate, read and free sequence as GetExtendedTcpTable,
+        ''' with the UDP owner-PID table, its rows read and stepped as UDP rows.
         ''' </summary>
         Public Shared Function GetExtendedUDPTable(ByVal sorted As Boolean) As TcpTable
             Dim tcpRows As New List(Of TcpRow)()
@@ -141,16 +151,16 @@ Namespace NetworkToolset.NetStat
             Dim tcpTablePtr As IntPtr = IntPtr.Zero
             Dim tcpTableLength As Integer = 0
 
-            If IpHelper.GetExtendedUdpTable(tcpTablePtr, tcpTableLength, sorted, 2, IpHelper.TcpTableType.OwnerPidAll, 0) <> 0 Then
+            If IpHelper.GetExtendedUdpTable(tcpTablePtr, tcpTableLength, sorted, 2, IpHelper.UdpTableType.OwnerPid, 0) <> 0 Then
                 Try
                     tcpTablePtr = Marshal.AllocHGlobal(tcpTableLength)
-                    If IpHelper.GetExtendedTcpTable(tcpTablePtr, tcpTableLength, True, 2, IpHelper.TcpTableType.OwnerPidAll, 0) = 0 Then
+                    If IpHelper.GetExtendedUdpTable(tcpTablePtr, tcpTableLength, True, 2, IpHelper.UdpTableType.OwnerPid, 0) = 0 Then
                         Dim table As IpHelper.TcpTable = CType(Marshal.PtrToStructure(tcpTablePtr, GetType(IpHelper.TcpTable)), IpHelper.TcpTable)
 
                         Dim rowPtr As IntPtr = New IntPtr(tcpTablePtr.ToInt64() + Marshal.SizeOf(CObj(table.length)))
                         For i As Integer = 0 To table.length - 1
-                            tcpRows.Add(New TcpRow(CType(Marshal.PtrToStructure(rowPtr, GetType(IpHelper.TcpRow)), IpHelper.TcpRow)))
-                            rowPtr = New IntPtr(rowPtr.ToInt64() + Marshal.SizeOf(GetType(IpHelper.TcpRow)))
+                            tcpRows.Add(New TcpRow(CType(Marshal.PtrToStructure(rowPtr, GetType(IpHelper.UdpRow)), IpHelper.UdpRow)))
+                            rowPtr = New IntPtr(rowPtr.ToInt64() + Marshal.SizeOf(GetType(IpHelper.UdpRow)))
                         Next
                     End If
                 Finally
