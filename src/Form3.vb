@@ -74,12 +74,11 @@ Public Class Form3
 
     'Delete Button
     Private Sub btnDelete_Click(sender As Object, e As EventArgs) Handles btnDelete.Click
-        For str As Integer = 0 To listAutoComplete.SelectedItems.Count - 1
-            ' Each RemoveAt shifts the later entries up and drops the removed one from the
-            ' selection, so index 0 of SelectedIndices is always the next selected entry. The
-            ' count is read once at loop start; with nothing selected the loop does not run, but
-            ' the list is still saved.
-            listAutoComplete.Items.RemoveAt(listAutoComplete.SelectedIndices(0))
+        For Each index As Integer In listAutoComplete.SelectedIndices.Cast(Of Integer).Reverse.ToArray
+            ' The selected indices are read before any removal and removed from the last one up,
+            ' so each still names its entry (Mono's ListBox also clears the selection on RemoveAt).
+            ' With nothing selected the loop does not run, but the list is still saved.
+            listAutoComplete.Items.RemoveAt(index)
         Next
 
         processToolTipForListAutoComplete()
@@ -101,10 +100,9 @@ Public Class Form3
     Private Sub listAutoComplete_KeyUp(sender As Object, e As KeyEventArgs) Handles listAutoComplete.KeyUp
         'Delete Item From List
         If e.KeyCode = Keys.Delete Then
-            For str As Integer = 0 To listAutoComplete.SelectedItems.Count - 1
-                ' Each RemoveAt shifts the later entries up, so SelectedIndices(0) is always the
-                ' next selected entry.
-                listAutoComplete.Items.RemoveAt(listAutoComplete.SelectedIndices(0))
+            For Each index As Integer In listAutoComplete.SelectedIndices.Cast(Of Integer).Reverse.ToArray
+                ' Removed from the last selected entry up, so each index still names its entry.
+                listAutoComplete.Items.RemoveAt(index)
             Next
 
             processToolTipForListAutoComplete()
