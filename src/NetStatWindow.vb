@@ -3,8 +3,8 @@ Imports Network_Toolset.NetworkToolset.Modules
 Imports Network_Toolset.NetworkToolset.NetStat
 
 Public Class NetStatWindow
-    Private sortColumn As Integer = -1
-    Private sortOrder As SortOrder = SortOrder.None
+    Private sortedColumn As Integer = -1
+    Private columnSortOrder As SortOrder = SortOrder.None
 
     Private Sub NetStatWindow_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         fillConnections()
@@ -34,14 +34,14 @@ Public Class NetStatWindow
 
     'Sort on a column click; a second click on the same column reverses the order
     Private Sub listConnections_ColumnClick(sender As Object, e As ColumnClickEventArgs) Handles listConnections.ColumnClick
-        If e.Column = sortColumn And sortOrder = SortOrder.Ascending Then
-            sortOrder = SortOrder.Descending
+        If e.Column = sortedColumn And columnSortOrder = SortOrder.Ascending Then
+            columnSortOrder = SortOrder.Descending
         Else
-            sortOrder = SortOrder.Ascending
+            columnSortOrder = SortOrder.Ascending
         End If
-        sortColumn = e.Column
-        listConnections.ListViewItemSorter = New ListViewComparer(sortColumn, sortOrder)
-        listConnections.Sort()
+        sortedColumn = e.Column
+        ' Setting the sorter sorts the list.
+        listConnections.ListViewItemSorter = New ListViewComparer(sortedColumn, columnSortOrder)
     End Sub
 
     Private Sub NetStatWindow_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing

@@ -15,9 +15,18 @@ Public Class NetStatTests
             Dim udpPort = CType(udp.Client.LocalEndPoint, IPEndPoint).Port.ToString
 
             NewMainWindow().NetStatToolStripMenuItem.PerformClick()
-            Dim rows = netStatWindowInstance.listConnections.Items.Cast(Of ListViewItem)().Select(Function(item) String.Join(" ", item.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text))).ToList()
+            Dim list = netStatWindowInstance.listConnections
+            Dim rows = list.Items.Cast(Of ListViewItem)().Select(Function(item) String.Join(" ", item.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text))).ToList()
             Assert.Contains($"TCP 127.0.0.1 {tcpPort} 0.0.0.0 0 Listen {pid}", rows)
             Assert.Contains($"UDP 127.0.0.1 {udpPort}    {pid}", rows)
+
+            ' A click on Local Port sorts by it; a second click reverses.
+            Dim localPorts = Function() list.Items.Cast(Of ListViewItem)().Select(Function(item) CInt(item.SubItems(2).Text)).ToList()
+            Dim clickLocalPort = Sub() GetType(ListView).GetMethod("OnColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list, {New ColumnClickEventArgs(2)})
+            clickLocalPort()
+            Assert.Equal(localPorts().OrderBy(Function(port) port), localPorts())
+            clickLocalPort()
+            Assert.Equal(localPorts().OrderByDescending(Function(port) port), localPorts())
             netStatWindowInstance.Close()
             Assert.Null(netStatWindowInstance)
         End Using
