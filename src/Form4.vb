@@ -12,7 +12,7 @@ Partial Public Class Form4
         ElseIf txtMAC.Text.Trim.Length <> 17 Then
             MsgBox("Invalid MAC Address Syntax.  String is not long enough.", MsgBoxStyle.Information, Me.Text)
             Return
-        ElseIf System.Text.RegularExpressions.Regex.IsMatch(txtMAC.Text, "\A(?:[0-9A-Za-z]{2}(?::|-)[0-9A-Za-z]{2}(?::|-)[0-9A-Za-z]{2}(?::|-)[0-9A-Za-z]{2}(?::|-)[0-9A-Za-z]{2}(?::|-)[0-9A-Za-z]{2})\Z", System.Text.RegularExpressions.RegexOptions.IgnoreCase Or System.Text.RegularExpressions.RegexOptions.Singleline) = False Then
+        ElseIf System.Text.RegularExpressions.Regex.IsMatch(txtMAC.Text.Trim, "\A(?:[0-9A-Fa-f]{2}(?::|-)[0-9A-Fa-f]{2}(?::|-)[0-9A-Fa-f]{2}(?::|-)[0-9A-Fa-f]{2}(?::|-)[0-9A-Fa-f]{2}(?::|-)[0-9A-Fa-f]{2})\Z", System.Text.RegularExpressions.RegexOptions.IgnoreCase Or System.Text.RegularExpressions.RegexOptions.Singleline) = False Then
             MsgBox("Invalid MAC Address Syntax.  String must be in 00-00-00-00-00-00 or 00:00:00:00:00:00 syntax.", MsgBoxStyle.Information, Me.Text)
             Return
         End If
@@ -30,7 +30,12 @@ Partial Public Class Form4
             ' Blocks the form until arp exits.
             arpProcess.WaitForExit()
 
-            MsgBox("Operation Complete.", MsgBoxStyle.Information, Me.Text)
+            If arpProcess.ExitCode = 0 Then
+                MsgBox("Operation Complete.", MsgBoxStyle.Information, Me.Text)
+            Else
+                MsgBox("The ARP entry could not be added.", MsgBoxStyle.Critical, Me.Text)
+            End If
+            arpProcess.Dispose()
 
         Catch ex As ComponentModel.Win32Exception
             MsgBox("There was an error while launching the elevated process.", MsgBoxStyle.Critical, Me.Text)
@@ -55,7 +60,7 @@ Partial Public Class Form4
     End Sub
 
     Private Sub txtMAC_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMAC.LostFocus
-        If System.Text.RegularExpressions.Regex.IsMatch(txtMAC.Text, "\A(?:[0-9A-Za-z]{2}(?::|-)[0-9A-Za-z]{2}(?::|-)[0-9A-Za-z]{2}(?::|-)[0-9A-Za-z]{2}(?::|-)[0-9A-Za-z]{2}(?::|-)[0-9A-Za-z]{2})\Z", System.Text.RegularExpressions.RegexOptions.IgnoreCase Or System.Text.RegularExpressions.RegexOptions.Singleline) = False Then
+        If System.Text.RegularExpressions.Regex.IsMatch(txtMAC.Text.Trim, "\A(?:[0-9A-Fa-f]{2}(?::|-)[0-9A-Fa-f]{2}(?::|-)[0-9A-Fa-f]{2}(?::|-)[0-9A-Fa-f]{2}(?::|-)[0-9A-Fa-f]{2}(?::|-)[0-9A-Fa-f]{2})\Z", System.Text.RegularExpressions.RegexOptions.IgnoreCase Or System.Text.RegularExpressions.RegexOptions.Singleline) = False Then
             txtMAC.BackColor = Color.Red
         End If
     End Sub

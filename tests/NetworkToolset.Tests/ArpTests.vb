@@ -19,6 +19,11 @@ Public Class ArpTests
         add.txtMAC.Text = "00:11:22:33:44:55"
         Assert.Equal({"Operation Complete."}, Answer(AddressOf add.btnAdd.PerformClick))
         Assert.Equal("00:11:22:33:44:55", getMACFromArpData(getArpData(), "10.77.0.5"))
+        ' No route leads to 10.78.0.5, so arp fails.
+        add.txtIP.Text = "10.78.0.5"
+        Assert.Equal({"The ARP entry could not be added."}, Answer(AddressOf add.btnAdd.PerformClick))
+        ' Here no shield is drawn, and the shield image still builds.
+        Network_Toolset.NetworkToolset.UACImage.GetUACShieldImage()
         add.Close()
         Assert.Null(addMACAddressToARPTableWindowInstance)
     End Sub
@@ -29,7 +34,8 @@ Public Class ArpTests
         add.Show()
         For Each attempt In {({"10.77.0.256", "00:11:22:33:44:66"}, "Invalid IP Address Syntax."),
                              ({"10.77.0.6", "00:11:22:33:44"}, "Invalid MAC Address Syntax.  String is not long enough."),
-                             ({"10.77.0.6", "00:11:22:33:44_66"}, "Invalid MAC Address Syntax.  String must be in 00-00-00-00-00-00 or 00:00:00:00:00:00 syntax.")}
+                             ({"10.77.0.6", "00:11:22:33:44_66"}, "Invalid MAC Address Syntax.  String must be in 00-00-00-00-00-00 or 00:00:00:00:00:00 syntax."),
+                             ({"10.77.0.6", "00:11:22:33:44:6g"}, "Invalid MAC Address Syntax.  String must be in 00-00-00-00-00-00 or 00:00:00:00:00:00 syntax.")}
             add.txtIP.Text = attempt.Item1(0)
             add.txtMAC.Text = attempt.Item1(1)
             Assert.Equal({attempt.Item2}, Answer(AddressOf add.btnAdd.PerformClick))

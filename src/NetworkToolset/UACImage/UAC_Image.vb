@@ -13,7 +13,7 @@ Module UAC_Image
     End Sub
 
     Public Function GetUACShieldImage() As Bitmap
-        ' Built once and cached for the life of the process.
+        ' Built once a shield is found, then cached for the life of the process.
         Static bmp18x18 As Bitmap
         If bmp18x18 Is Nothing Then
             Dim btn As New Button
@@ -52,11 +52,18 @@ Module UAC_Image
             Dim w As Integer = right - left + 1
             Dim h As Integer = bottom - top + 1
 
-            bmp18x18 = New Bitmap(w, h)
+            ' With no shield drawn every pixel is background, so nothing is cropped and Nothing
+            ' is returned.
+            If w > 0 Then
+                bmp18x18 = New Bitmap(w, h)
 
-            ' draw the shield icon
-            Dim gr As Graphics = Graphics.FromImage(bmp18x18)
-            gr.DrawImage(bmp50x50, 0, 0, New Rectangle(left, top, w, h), GraphicsUnit.Pixel)
+                ' draw the shield icon
+                Dim gr As Graphics = Graphics.FromImage(bmp18x18)
+                gr.DrawImage(bmp50x50, 0, 0, New Rectangle(left, top, w, h), GraphicsUnit.Pixel)
+                gr.Dispose()
+            End If
+            bmp50x50.Dispose()
+            btn.Dispose()
         End If
         Return bmp18x18
     End Function
