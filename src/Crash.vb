@@ -69,15 +69,17 @@ Public Class Crash
     Sub blink()
         ' Abort from FormClosing ends the loop through ThreadAbortException, caught below.
         Try
-            CheckForIllegalCrossThreadCalls = False
             While True
-                If header.Visible = True Then
-                    header.Visible = False
-                Else
-                    If header.Visible = False Then
-                        header.Visible = True
-                    End If
-                End If
+                ' The toggle runs on the UI thread, which owns header.
+                Me.Invoke(New MethodInvoker(Sub()
+                                                If header.Visible = True Then
+                                                    header.Visible = False
+                                                Else
+                                                    If header.Visible = False Then
+                                                        header.Visible = True
+                                                    End If
+                                                End If
+                                            End Sub))
                 ' 250 ms per toggle, so the header shows and hides once every 500 ms.
                 Thread.Sleep(250)
             End While

@@ -18,10 +18,14 @@ Public Class CrashTests
         Catch ex As Exception
             failure = ex
         End Try
+        Control.CheckForIllegalCrossThreadCalls = True
         Dim shown = Answer(Sub() CrashModule.ProgramCrashDetected(failure, False))
         Assert.Single(shown)
         Assert.StartsWith("Something broke." & vbCrLf & vbCrLf & "Exception occured at", shown(0))
         Assert.Contains(NameOf(CrashReportShowsMessageAndStackTraceAndClosingEndsTheProgram), shown(0))
         Assert.True(exitRequested)
+        ' The header blinks through the UI thread and leaves the cross-thread check on.
+        Assert.True(Control.CheckForIllegalCrossThreadCalls)
+        Control.CheckForIllegalCrossThreadCalls = False
     End Sub
 End Class
