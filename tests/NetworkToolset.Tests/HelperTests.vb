@@ -21,8 +21,28 @@ Public Class HelperTests
         Assert.True(isItAnIPAddress(" 10.0.0.1 "))
         Assert.False(isItAnIPAddress("10.0.0.256"))
         Assert.True(isItAnIPAddress("fe80::1"))
+        Assert.True(isItAnIPAddress("::1"))
+        Assert.False(isItAnIPAddress("server1"))
         Assert.False(isItAnIPAddress("bad host!"))
         Assert.False(isItAnIPAddress(""))
+    End Sub
+
+    <Fact>
+    Sub GetIPProperiesReadsAStaticAdapterFromTheRegistry()
+        Dim path = "SYSTEM\CurrentControlSet\services\Tcpip\Parameters\Interfaces\{nt-test}"
+        Using adapter = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(path)
+            adapter.SetValue("IPAddress", {"10.0.0.5", "10.0.0.6"}, Microsoft.Win32.RegistryValueKind.MultiString)
+            adapter.SetValue("SubnetMask", {"255.255.255.0", "255.255.0.0"}, Microsoft.Win32.RegistryValueKind.MultiString)
+            adapter.SetValue("DefaultGateway", {"10.0.0.1"}, Microsoft.Win32.RegistryValueKind.MultiString)
+        End Using
+        Try
+            Dim properties = getIPProperies("{nt-test}", False)
+            Assert.Equal("10.0.0.5,10.0.0.6", properties.IPAddress)
+            Assert.Equal("255.255.255.0,255.255.0.0", properties.SubnetMask)
+            Assert.Equal("10.0.0.1", properties.GatewayAddress)
+        Finally
+            Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(path)
+        End Try
     End Sub
 
     <Fact>

@@ -81,7 +81,7 @@ Module Module1
             If WPCARD.OperationalStatus = Net.NetworkInformation.OperationalStatus.Up Then
                 ' Interfaces without IPv4 properties are skipped, so only IPv4 addresses are
                 ' returned.
-                If Not isItNull(WPCARD.GetIPProperties.GetIPv4Properties) Then
+                If WPCARD.Supports(Net.NetworkInformation.NetworkInterfaceComponent.IPv4) AndAlso Not isItNull(WPCARD.GetIPProperties.GetIPv4Properties) Then
                     ' The DHCP flag decides which set of registry values getIPProperies reads.
                     TempIPProperties = getIPProperies(WPCARD.Id, WPCARD.GetIPProperties.GetIPv4Properties.IsDhcpEnabled)
                     IPAddresses.Add(TempIPProperties.IPAddress)
@@ -109,6 +109,7 @@ Module Module1
 
         ' ReadToEnd blocks until arp closes its output.
         Dim strResult As String = arpProcess.StandardOutput.ReadToEnd
+        arpProcess.Dispose()
         Return strResult
 
     End Function
@@ -134,7 +135,7 @@ Module Module1
         If System.Text.RegularExpressions.Regex.IsMatch(input, "\A(?:\A(?:25[0-5]|2[0-4][0-9]|1[0-9]{2}|[1-9]?[0-9])\.(?:25[0-5]|2[0-4][0-9]|1[0-9]{2}|[1-9]?[0-9])\.(?:25[0-5]|2[0-4][0-9]|1[0-9]{2}|[1-9]?[0-9])\.(?:25[0-5]|2[0-4][0-9]|1[0-9]{2}|[1-9]?[0-9])\Z)\Z") Then
             Return True
             'Check for IPv6
-        ElseIf System.Text.RegularExpressions.Regex.IsMatch(input, "^[0-9:a-z]+$", System.Text.RegularExpressions.RegexOptions.Multiline) Then
+        ElseIf System.Text.RegularExpressions.Regex.IsMatch(input, "^[0-9a-f]*(:[0-9a-f]*){2,7}$", System.Text.RegularExpressions.RegexOptions.Multiline) Then
             Return True
         Else
             Return False
@@ -163,7 +164,7 @@ Module Module1
     Public Function getIPProperies(ByVal guid As String, ByVal dhcp As Boolean) As IPPropertiesStructure
         Dim regKey1 As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine
         ' Opened read-only under the adapter Id passed in by the caller.
-        Dim regKey2 As Microsoft.Win32.RegistryKey = regKey1.OpenSubKey("SYSTEM\ControlSet001\services\Tcpip\Parameters\Interfaces\" + guid, False)
+        Dim regKey2 As Microsoft.Win32.RegistryKey = regKey1.OpenSubKey("SYSTEM\CurrentControlSet\services\Tcpip\Parameters\Interfaces\" + guid, False)
 
         Dim ipProperties As New IPPropertiesStructure
 
@@ -188,9 +189,9 @@ Module Module1
             ipProperties.IPAddress = regKey2.GetValue("IPAddress", "(none specified)").ToString
 
             ' Multi-string registry values come back as String arrays, and ToString on them yields
-            ' "System.String[]". That text is replaced by the placeholder.
+            ' "System.String[]". Their addresses are then joined with commas.
             If ipProperties.IPAddress = "System.String[]" Then
-                ipProperties.IPAddress = "(none specified)"
+                ipProperties.IPAddress = String.Join(",", CType(regKey2.GetValue("IPAddress"), String()))
             End If
 
             Try
@@ -198,11 +199,11 @@ Module Module1
             Catch ex As Exception
                 ipProperties.DNSServers = Nothing
             End Try
-            ipProperties.GatewayAddress = regKey2.GetValue("DefaultGateway", "(none specified)")
+            ipProperties.GatewayAddress = String.Join(",", CType(regKey2.GetValue("DefaultGateway", New String() {"(none specified)"}), String()))
             ipProperties.SubnetMask = regKey2.GetValue("SubnetMask", "(none specified)").ToString
 
             If ipProperties.SubnetMask = "System.String[]" Then
-                ipProperties.SubnetMask = "(none specified)"
+                ipProperties.SubnetMask = String.Join(",", CType(regKey2.GetValue("SubnetMask"), String()))
             End If
 
             ipProperties.Domain = regKey2.GetValue("Domain", "(none specified)")

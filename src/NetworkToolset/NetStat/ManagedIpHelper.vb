@@ -118,7 +118,7 @@ Namespace NetworkToolset.NetStat
                     ' The buffer is sized from the first call. If the table grows before the
                     ' second call, that call fails and the result is empty.
                     tcpTablePtr = Marshal.AllocHGlobal(tcpTableLength)
-                    If IpHelper.GetExtendedTcpTable(tcpTablePtr, tcpTableLength, True, 2, IpHelper.TcpTableType.OwnerPidAll, 0) = 0 Then
+                    If IpHelper.GetExtendedTcpTable(tcpTablePtr, tcpTableLength, sorted, 2, IpHelper.TcpTableType.OwnerPidAll, 0) = 0 Then
                         Dim table As IpHelper.TcpTable = CType(Marshal.PtrToStructure(tcpTablePtr, GetType(IpHelper.TcpTable)), IpHelper.TcpTable)
 
                         ' Rows start right after the count field and are read at a fixed stride of
@@ -154,7 +154,7 @@ Namespace NetworkToolset.NetStat
             If IpHelper.GetExtendedUdpTable(tcpTablePtr, tcpTableLength, sorted, 2, IpHelper.UdpTableType.OwnerPid, 0) <> 0 Then
                 Try
                     tcpTablePtr = Marshal.AllocHGlobal(tcpTableLength)
-                    If IpHelper.GetExtendedUdpTable(tcpTablePtr, tcpTableLength, True, 2, IpHelper.UdpTableType.OwnerPid, 0) = 0 Then
+                    If IpHelper.GetExtendedUdpTable(tcpTablePtr, tcpTableLength, sorted, 2, IpHelper.UdpTableType.OwnerPid, 0) = 0 Then
                         Dim table As IpHelper.TcpTable = CType(Marshal.PtrToStructure(tcpTablePtr, GetType(IpHelper.TcpTable)), IpHelper.TcpTable)
 
                         Dim rowPtr As IntPtr = New IntPtr(tcpTablePtr.ToInt64() + Marshal.SizeOf(CObj(table.length)))
