@@ -50,17 +50,17 @@ Namespace NetworkToolset.NetStat
         Private m_state As TcpState
         Private m_processId As Integer
 
-        Public Sub New(ByVal tcpRow__1 As IpHelper.TcpRow)
-            Me.m_state = tcpRow__1.state
-            Me.m_processId = tcpRow__1.owningPid
+        Public Sub New(ByVal row As IpHelper.TcpRow)
+            Me.m_state = row.state
+            Me.m_processId = row.owningPid
 
             ' localPort1 is the high byte, so bytes 1 and 187 give 1 * 256 + 187 = 443.
-            Dim localPort As Integer = tcpRow__1.localPort1 * 256 + tcpRow__1.localPort2
-            Dim localAddress As Long = tcpRow__1.localAddr
+            Dim localPort As Integer = row.localPort1 * 256 + row.localPort2
+            Dim localAddress As Long = row.localAddr
             Me.m_localEndPoint = New IPEndPoint(localAddress, localPort)
 
-            Dim remotePort As Integer = tcpRow__1.remotePort1 * 256 + tcpRow__1.remotePort2
-            Dim remoteAddress As Long = tcpRow__1.remoteAddr
+            Dim remotePort As Integer = row.remotePort1 * 256 + row.remotePort2
+            Dim remoteAddress As Long = row.remoteAddr
             Me.m_remoteEndPoint = New IPEndPoint(remoteAddress, remotePort)
         End Sub
 
@@ -70,7 +70,7 @@ Namespace NetworkToolset.NetStat
         ''' </summary>
         Public Sub New(ByVal udpRow As IpHelper.UdpRow)
             Me.m_processId = udpRow.owningPid
-            Me.m_localEndPoint = New IPEndPoint(CLng(udpRow.localAddr), udpRow.localPort1 * 256 + udpRow.localPort2)
+            Me.m_localEndPoint = New IPEndPoint(udpRow.localAddr, udpRow.localPort1 * 256 + udpRow.localPort2)
         End Sub
 
         Public ReadOnly Property LocalEndPoint() As IPEndPoint
@@ -113,17 +113,17 @@ Namespace NetworkToolset.NetStat
 
             ' The first call, with no buffer, only reports the size it needs in tcpTableLength. If
             ' it returns 0, no rows are read.
-            If IpHelper.GetExtendedTcpTable(tcpTablePtr, tcpTableLength, sorted, 2, IpHelper.TcpTableType.OwnerPidAll, 0) <> 0 Then
+            If IpHelper.GetExtendedTcpTable(tcpTablePtr, tcpTableLength, sorted, Sockets.AddressFamily.InterNetwork, IpHelper.TcpTableType.OwnerPidAll, 0) <> 0 Then
                 Try
                     ' The buffer is sized from the first call. If the table grows before the
                     ' second call, that call fails and the result is empty.
                     tcpTablePtr = Marshal.AllocHGlobal(tcpTableLength)
-                    If IpHelper.GetExtendedTcpTable(tcpTablePtr, tcpTableLength, sorted, 2, IpHelper.TcpTableType.OwnerPidAll, 0) = 0 Then
+                    If IpHelper.GetExtendedTcpTable(tcpTablePtr, tcpTableLength, sorted, Sockets.AddressFamily.InterNetwork, IpHelper.TcpTableType.OwnerPidAll, 0) = 0 Then
                         Dim table As IpHelper.TcpTable = CType(Marshal.PtrToStructure(tcpTablePtr, GetType(IpHelper.TcpTable)), IpHelper.TcpTable)
 
                         ' Rows start right after the count field and are read at a fixed stride of
                         ' one TcpRow structure size.
-                        Dim rowPtr As IntPtr = New IntPtr(tcpTablePtr.ToInt64() + Marshal.SizeOf(CObj(table.length)))
+                        Dim rowPtr As IntPtr = New IntPtr(tcpTablePtr.ToInt64() + Marshal.SizeOf(table.length))
                         For i As Integer = 0 To table.length - 1
                             tcpRows.Add(New TcpRow(CType(Marshal.PtrToStructure(rowPtr, GetType(IpHelper.TcpRow)), IpHelper.TcpRow)))
                             rowPtr = New IntPtr(rowPtr.ToInt64() + Marshal.SizeOf(GetType(IpHelper.TcpRow)))
@@ -146,31 +146,31 @@ Namespace NetworkToolset.NetStat
         ''' with the UDP owner-PID table, its rows read and stepped as UDP rows.
         ''' </summary>
         Public Shared Function GetExtendedUDPTable(ByVal sorted As Boolean) As TcpTable
-            Dim tcpRows As New List(Of TcpRow)()
+            Dim udpRows As New List(Of TcpRow)()
 
-            Dim tcpTablePtr As IntPtr = IntPtr.Zero
-            Dim tcpTableLength As Integer = 0
+            Dim udpTablePtr As IntPtr = IntPtr.Zero
+            Dim udpTableLength As Integer = 0
 
-            If IpHelper.GetExtendedUdpTable(tcpTablePtr, tcpTableLength, sorted, 2, IpHelper.UdpTableType.OwnerPid, 0) <> 0 Then
+            If IpHelper.GetExtendedUdpTable(udpTablePtr, udpTableLength, sorted, Sockets.AddressFamily.InterNetwork, IpHelper.UdpTableType.OwnerPid, 0) <> 0 Then
                 Try
-                    tcpTablePtr = Marshal.AllocHGlobal(tcpTableLength)
-                    If IpHelper.GetExtendedUdpTable(tcpTablePtr, tcpTableLength, sorted, 2, IpHelper.UdpTableType.OwnerPid, 0) = 0 Then
-                        Dim table As IpHelper.TcpTable = CType(Marshal.PtrToStructure(tcpTablePtr, GetType(IpHelper.TcpTable)), IpHelper.TcpTable)
+                    udpTablePtr = Marshal.AllocHGlobal(udpTableLength)
+                    If IpHelper.GetExtendedUdpTable(udpTablePtr, udpTableLength, sorted, Sockets.AddressFamily.InterNetwork, IpHelper.UdpTableType.OwnerPid, 0) = 0 Then
+                        Dim table As IpHelper.TcpTable = CType(Marshal.PtrToStructure(udpTablePtr, GetType(IpHelper.TcpTable)), IpHelper.TcpTable)
 
-                        Dim rowPtr As IntPtr = New IntPtr(tcpTablePtr.ToInt64() + Marshal.SizeOf(CObj(table.length)))
+                        Dim rowPtr As IntPtr = New IntPtr(udpTablePtr.ToInt64() + Marshal.SizeOf(table.length))
                         For i As Integer = 0 To table.length - 1
-                            tcpRows.Add(New TcpRow(CType(Marshal.PtrToStructure(rowPtr, GetType(IpHelper.UdpRow)), IpHelper.UdpRow)))
+                            udpRows.Add(New TcpRow(CType(Marshal.PtrToStructure(rowPtr, GetType(IpHelper.UdpRow)), IpHelper.UdpRow)))
                             rowPtr = New IntPtr(rowPtr.ToInt64() + Marshal.SizeOf(GetType(IpHelper.UdpRow)))
                         Next
                     End If
                 Finally
-                    If tcpTablePtr <> IntPtr.Zero Then
-                        Marshal.FreeHGlobal(tcpTablePtr)
+                    If udpTablePtr <> IntPtr.Zero Then
+                        Marshal.FreeHGlobal(udpTablePtr)
                     End If
                 End Try
             End If
 
-            Return New TcpTable(tcpRows)
+            Return New TcpTable(udpRows)
         End Function
     End Class
 End Namespace
