@@ -57,13 +57,11 @@ Public Class Crash
     Private Sub Crash_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Built once at load, so properties set after the form is shown are not displayed.
         crashdata.Text = Message & vbCrLf & vbCrLf & "Exception occured " & StackTraceData
-        Dim BlinkThread_thread As New Thread(AddressOf blink)
-        ' Lowest priority keeps the blink loop from competing with the UI thread.
-        BlinkThread_thread.Priority = ThreadPriority.Lowest
-        BlinkThread_thread.Start()
         ' Kept so FormClosing can abort the loop.
-        BlinkThread = BlinkThread_thread
-        BlinkThread_thread = Nothing
+        BlinkThread = New Thread(AddressOf blink)
+        ' Lowest priority keeps the blink loop from competing with the UI thread.
+        BlinkThread.Priority = ThreadPriority.Lowest
+        BlinkThread.Start()
     End Sub
 
     Sub blink()

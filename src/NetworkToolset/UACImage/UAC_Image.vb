@@ -7,8 +7,7 @@ Module UAC_Image
         ' The native shield is drawn only when the button uses the System flat style.
         btn.FlatStyle = FlatStyle.System
         ' BCM_SETSHIELD with lParam 1 turns the shield on.
-        SendMessage(New Runtime.InteropServices.HandleRef(btn, btn.Handle), _
-            &H160C, 0, &H1)
+        SendMessage(btn.Handle, &H160C, 0, &H1)
 
     End Sub
 
