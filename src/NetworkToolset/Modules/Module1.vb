@@ -72,18 +72,18 @@ Module Module1
     Public Function getMachineIPAddresses() As ArrayList
         Dim IPAddresses As New ArrayList
         Dim TempIPProperties As IPPropertiesStructure
-        For Each WPCARD As System.Net.NetworkInformation.NetworkInterface In System.Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces()
-            If WPCARD.Name.ToLower.Contains("loopback") Or WPCARD.Name.ToLower.Contains("isatap") _
-            Or WPCARD.Name.ToLower.Contains("teredo tunneling") Or WPCARD.Name.ToLower.Contains("bluetooth") _
-            And Not WPCARD.OperationalStatus = Net.NetworkInformation.OperationalStatus.Up Then
+        For Each adapter As System.Net.NetworkInformation.NetworkInterface In System.Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces()
+            If adapter.Name.ToLower.Contains("loopback") Or adapter.Name.ToLower.Contains("isatap") _
+            Or adapter.Name.ToLower.Contains("teredo tunneling") Or adapter.Name.ToLower.Contains("bluetooth") _
+            And Not adapter.OperationalStatus = Net.NetworkInformation.OperationalStatus.Up Then
                 Continue For
             End If
-            If WPCARD.OperationalStatus = Net.NetworkInformation.OperationalStatus.Up Then
+            If adapter.OperationalStatus = Net.NetworkInformation.OperationalStatus.Up Then
                 ' Interfaces without IPv4 properties are skipped, so only IPv4 addresses are
                 ' returned.
-                If WPCARD.Supports(Net.NetworkInformation.NetworkInterfaceComponent.IPv4) AndAlso Not isItNull(WPCARD.GetIPProperties.GetIPv4Properties) Then
+                If adapter.Supports(Net.NetworkInformation.NetworkInterfaceComponent.IPv4) AndAlso Not isItNull(adapter.GetIPProperties.GetIPv4Properties) Then
                     ' The DHCP flag decides which set of registry values getIPProperies reads.
-                    TempIPProperties = getIPProperies(WPCARD.Id, WPCARD.GetIPProperties.GetIPv4Properties.IsDhcpEnabled)
+                    TempIPProperties = getIPProperies(adapter.Id, adapter.GetIPProperties.GetIPv4Properties.IsDhcpEnabled)
                     IPAddresses.Add(TempIPProperties.IPAddress)
                 End If
             End If

@@ -61,26 +61,26 @@ Module Ports_Database_Shared_Modules
     End Function
 
     ''' <summary>
-    ''' Same layout as makeLegacyHash, except that the variable SHA1 holds a SHA-512 provider (128
-    ''' hex characters). The result is 64 + 16 + 64 + 16 = 160 characters, so its output never
+    ''' Same layout as makeLegacyHash, except that SHA-512 (128 hex characters) takes the place of
+    ''' SHA-1. The result is 64 + 16 + 64 + 16 = 160 characters, so its output never
     ''' matches makeLegacyHash's.
     ''' </summary>
     Public Function makeHash(ByVal sourceText As String) As String
         Dim UE As UnicodeEncoding = New UnicodeEncoding()
         Dim byteSourceText As Byte() = UE.GetBytes(sourceText)
         Dim Md5 As MD5CryptoServiceProvider
-        Dim SHA1 As SHA512CryptoServiceProvider = New SHA512CryptoServiceProvider()
+        Dim SHA512 As SHA512CryptoServiceProvider = New SHA512CryptoServiceProvider()
         Md5 = New MD5CryptoServiceProvider
         Dim byteHashMD5 As Byte()
-        Dim byteHash1 As Byte()
-        byteHash1 = SHA1.ComputeHash(byteSourceText)
+        Dim byteHashSHA512 As Byte()
+        byteHashSHA512 = SHA512.ComputeHash(byteSourceText)
         byteHashMD5 = Md5.ComputeHash(byteSourceText)
-        Dim stringHash1 As String = System.BitConverter.ToString(byteHash1).ToLower.Replace("-", "")
-        Dim stringHash1FirstHalf As String
-        Dim stringHash1SecondHalf As String
-        Dim lengthStringHash1 As Short = stringHash1.Length
-        stringHash1FirstHalf = stringHash1.Substring(0, CInt(lengthStringHash1 / 2))
-        stringHash1SecondHalf = stringHash1.Substring(CInt(lengthStringHash1 / 2), CInt(lengthStringHash1 / 2))
+        Dim stringHashSHA512 As String = System.BitConverter.ToString(byteHashSHA512).ToLower.Replace("-", "")
+        Dim stringHashSHA512FirstHalf As String
+        Dim stringHashSHA512SecondHalf As String
+        Dim lengthStringHashSHA512 As Short = stringHashSHA512.Length
+        stringHashSHA512FirstHalf = stringHashSHA512.Substring(0, CInt(lengthStringHashSHA512 / 2))
+        stringHashSHA512SecondHalf = stringHashSHA512.Substring(CInt(lengthStringHashSHA512 / 2), CInt(lengthStringHashSHA512 / 2))
         Dim stringHashMD5 As String = System.BitConverter.ToString(byteHashMD5).ToLower.Replace("-", "")
         Dim stringHashMD5FirstHalf As String
         Dim stringHashMD5SecondHalf As String
@@ -88,19 +88,19 @@ Module Ports_Database_Shared_Modules
         stringHashMD5FirstHalf = stringHashMD5.Substring(0, CInt(lengthStringHashMD5 / 2))
         stringHashMD5SecondHalf = stringHashMD5.Substring(CInt(lengthStringHashMD5 / 2), CInt(lengthStringHashMD5 / 2))
         Dim resultHash As String
-        resultHash = stringHash1FirstHalf & stringHashMD5FirstHalf & stringHash1SecondHalf & stringHashMD5SecondHalf
+        resultHash = stringHashSHA512FirstHalf & stringHashMD5FirstHalf & stringHashSHA512SecondHalf & stringHashMD5SecondHalf
         stringHashMD5 = Nothing
-        stringHash1 = Nothing
-        lengthStringHash1 = Nothing
+        stringHashSHA512 = Nothing
+        lengthStringHashSHA512 = Nothing
         lengthStringHashMD5 = Nothing
-        stringHash1FirstHalf = Nothing
+        stringHashSHA512FirstHalf = Nothing
         stringHashMD5FirstHalf = Nothing
-        stringHash1SecondHalf = Nothing
+        stringHashSHA512SecondHalf = Nothing
         stringHashMD5SecondHalf = Nothing
-        byteHash1 = Nothing
+        byteHashSHA512 = Nothing
         byteHashMD5 = Nothing
         Md5 = Nothing
-        SHA1 = Nothing
+        SHA512 = Nothing
         byteSourceText = Nothing
         UE = Nothing
         sourceText = Nothing
